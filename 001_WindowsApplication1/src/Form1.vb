@@ -133,6 +133,8 @@ Public Class Form1
             System.Runtime.InteropServices.Marshal.Copy(rgbBuffer, 0, bmpData.Scan0, fparams.Width * fparams.Height * 3)
             bmp.UnlockBits(bmpData)
             g.DrawImage(bmp, Rect)
+            ' Without a flush, Mono's GDI+ may never put a 24-bit picture on the window.
+            g.Flush()
         End While
         smx15m5X_SetStreamMode(HforThread, 0)
         smx15m5X_CloseDevice(HforThread)
@@ -429,6 +431,8 @@ Public Class Form1
             End If
             bmp.UnlockBits(bmpData)
             g.DrawImage(bmp, Rect)
+            ' Without a flush, Mono's GDI+ may never put a 24-bit picture on the window.
+            g.Flush()
             smx15m5X_SetStreamMode(tmp, 0)
 
             smx15m5X_CloseDevice(tmp)
