@@ -48,6 +48,21 @@ Public Class Form1Tests
         Return count
     End Function
 
+    Private Shared Function DarkPixelsOnScreen(label As Label) As Integer
+        Dim count = 0
+        Using shot As New Bitmap(label.Width, label.Height)
+            Using g = Graphics.FromImage(shot)
+                g.CopyFromScreen(label.PointToScreen(Point.Empty), Point.Empty, shot.Size)
+            End Using
+            For x = 2 To shot.Width - 3
+                For y = 2 To shot.Height - 3
+                    If shot.GetPixel(x, y).GetBrightness() < 0.3 Then count += 1
+                Next
+            Next
+        End Using
+        Return count
+    End Function
+
     Private Shared Function RedPixelsIn(rgb As Byte(), width As Integer) As Integer
         Return RedPixels(Function(x) Color.FromArgb(rgb((10 * width + x) * 3 + 2), rgb((10 * width + x) * 3 + 1), rgb((10 * width + x) * 3)), width)
     End Function
@@ -63,21 +78,30 @@ Public Class Form1Tests
 
     <Fact>
     Sub StartShowsTheFirstCamera()
-        Using f = ShowForm1()
-            Assert.Equal("0", f.res_l.Text)
-            Assert.Equal("100001", f.sernum_l.Text)
-            Assert.Equal("Color", f.sensor_l.Text)
-            Assert.Equal("2592", f.maxw_l.Text)
-            Assert.Equal("1944", f.maxh_l.Text)
-            Assert.Equal(f.vldeo_pb.Width.ToString, f.width_l.Text)
-            Assert.Equal(f.vldeo_pb.Height.ToString, f.height_l.Text)
-            Assert.Equal("0", f.startx_l.Text)
-            Assert.Equal("96", f.freq_l.Text)
-            Dim h = smx15m5X_OpenDevice(0), fr As Double
-            smx15m5X_GetFrameRate(h, fr)
-            smx15m5X_CloseDevice(h)
-            Assert.Equal(fr.ToString("F2"), f.TextBox1.Text)
-        End Using
+        Dim f As Form1 = Nothing, serialOnScreen As Integer
+        Dim look As New Timer With {.Interval = 300}
+        AddHandler look.Tick, Sub()
+                                  look.Stop()
+                                  f = DirectCast(Application.OpenForms(0), Form1)
+                                  serialOnScreen = DarkPixelsOnScreen(f.sernum_l)
+                                  f.Close()
+                              End Sub
+        look.Start()
+        WindowsApplication1.My.MyApplication.Main({})
+        Assert.True(serialOnScreen > 0)
+        Assert.Equal("0", f.res_l.Text)
+        Assert.Equal("100001", f.sernum_l.Text)
+        Assert.Equal("Color", f.sensor_l.Text)
+        Assert.Equal("2592", f.maxw_l.Text)
+        Assert.Equal("1944", f.maxh_l.Text)
+        Assert.Equal(f.vldeo_pb.Width.ToString, f.width_l.Text)
+        Assert.Equal(f.vldeo_pb.Height.ToString, f.height_l.Text)
+        Assert.Equal("0", f.startx_l.Text)
+        Assert.Equal("96", f.freq_l.Text)
+        Dim h = smx15m5X_OpenDevice(0), fr As Double
+        smx15m5X_GetFrameRate(h, fr)
+        smx15m5X_CloseDevice(h)
+        Assert.Equal(fr.ToString("F2"), f.TextBox1.Text)
     End Sub
 
     <Fact>
