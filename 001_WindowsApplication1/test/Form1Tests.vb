@@ -38,7 +38,7 @@ Public Class Form1Tests
         GetType(TrackBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(bar, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Counts the red pixels in row 10 of a picture whose pixels are blue, green, red.</summary>
+    ''' <summary>Counts the red pixels among the first width pixels of a row.</summary>
     Private Shared Function RedPixels(pixel As Func(Of Integer, Color), width As Integer) As Integer
         Dim count = 0
         For x = 0 To width - 1
