@@ -48,12 +48,17 @@ Public Class Form1Tests
         Return count
     End Function
 
+    Private Shared Function ScreenShot(control As Control) As Bitmap
+        Dim shot As New Bitmap(control.Width, control.Height)
+        Using g = Graphics.FromImage(shot)
+            g.CopyFromScreen(control.PointToScreen(Point.Empty), Point.Empty, shot.Size)
+        End Using
+        Return shot
+    End Function
+
     Private Shared Function DarkPixelsOnScreen(label As Label) As Integer
         Dim count = 0
-        Using shot As New Bitmap(label.Width, label.Height)
-            Using g = Graphics.FromImage(shot)
-                g.CopyFromScreen(label.PointToScreen(Point.Empty), Point.Empty, shot.Size)
-            End Using
+        Using shot = ScreenShot(label)
             For x = 2 To shot.Width - 3
                 For y = 2 To shot.Height - 3
                     If shot.GetPixel(x, y).GetBrightness() < 0.3 Then count += 1
@@ -68,10 +73,7 @@ Public Class Form1Tests
     End Function
 
     Private Shared Function RedPixelsOnScreen(box As PictureBox) As Integer
-        Using shot As New Bitmap(box.Width, box.Height)
-            Using g = Graphics.FromImage(shot)
-                g.CopyFromScreen(box.PointToScreen(Point.Empty), Point.Empty, shot.Size)
-            End Using
+        Using shot = ScreenShot(box)
             Return RedPixels(Function(x) shot.GetPixel(x, 10), box.Width)
         End Using
     End Function
