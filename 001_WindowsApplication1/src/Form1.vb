@@ -441,6 +441,6 @@ Public Class Form1
     End Sub
 
     Private Sub reset_b_Click(sender As System.Object, e As System.EventArgs) Handles reset_b.Click
-        FindDevice()
+        devnum = FindDevice()
     End Sub
 End Class

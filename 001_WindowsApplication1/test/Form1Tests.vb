@@ -256,7 +256,10 @@ Public Class Form1Tests
 
     <Fact>
     Sub ResetScansTheDeviceNumbersAgain()
-        Using f = ShowForm1()
+        Environment.SetEnvironmentVariable("SMX15M5X_CAMERAS", "0")
+        Dim f = ShowForm1()
+        Environment.SetEnvironmentVariable("SMX15M5X_CAMERAS", Nothing)
+        Using f
             Dim before = smx15m5X_OpenDevice(0)
             smx15m5X_CloseDevice(before)
             f.reset_b.PerformClick()
@@ -264,6 +267,9 @@ Public Class Form1Tests
             smx15m5X_CloseDevice(after)
             ' The scan opened the camera it found in between.
             Assert.Equal(before + 2, after)
+            ' The camera attached after the start is the one that the buttons now drive.
+            f.Button1.PerformClick()
+            Assert.Equal(1, StreamMode())
         End Using
     End Sub
 
