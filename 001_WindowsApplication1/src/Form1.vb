@@ -23,10 +23,11 @@ Public Class Form1
         Dim i As Integer
         Dim res As Integer = -1
         ' Tries device numbers 0 to 35 and returns the first one whose open call returns a
-        ' positive value. It returns -1 when none does.
+        ' positive value, closing that handle again. It returns -1 when none does.
         For i = 0 To 35
             res = smx15m5X_OpenDevice(i)
             If res > 0 Then
+                smx15m5X_CloseDevice(res)
                 Return i
             End If
         Next
