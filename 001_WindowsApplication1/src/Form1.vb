@@ -11,6 +11,7 @@ Public Class Form1
     Dim smode As Boolean = False
     Dim IsGrabStarted As Boolean = False
     Dim SNAP_ON As Boolean = False
+    Dim grabThread As Threading.Thread
     ''' <summary>
     ''' These arrays are fixed in size, so each frame must fit. Width*Height may be at most 5042945
     ''' bytes, and the RGB output, three bytes per pixel, at most 15116545. The 624x320 picture box
@@ -292,8 +293,11 @@ Public Class Form1
             IsGrabStarted = False
             show_b.Text = "Start"
         Else
+            ' Waits for the thread of the last Start to leave its loop, so that only one streams.
+            If grabThread IsNot Nothing Then grabThread.Join()
             IsGrabStarted = True
             show_b.Text = "Stop"
+            grabThread = thread
             thread.Start()
         End If
     End Sub
