@@ -401,6 +401,8 @@ Public Class Form1
         ' A snapshot is refused while the grab thread is streaming, so the two never drive the
         ' device at the same time.
         If IsGrabStarted = True Then
+            g.Dispose()
+            bmp.Dispose()
             Return
         End If
         ' The timeout is in milliseconds. Non-numeric text makes Val return 0.
@@ -442,6 +444,8 @@ Public Class Form1
 
             smx15m5X_CloseDevice(tmp)
         End If
+        g.Dispose()
+        bmp.Dispose()
 
     End Sub
 
