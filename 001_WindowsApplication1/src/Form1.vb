@@ -140,6 +140,8 @@ Public Class Form1
         End While
         smx15m5X_SetStreamMode(HforThread, 0)
         smx15m5X_CloseDevice(HforThread)
+        g.Dispose()
+        bmp.Dispose()
 
     End Sub
 
