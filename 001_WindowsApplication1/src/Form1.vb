@@ -189,9 +189,9 @@ Public Class Form1
             smx15m5X_GetExposureMinMaxMs(tmp, min, maxExp)
             ' This overwrites maxExp from the call above, so the slider spans up to the exposure
             ' limit set by the current frame rate. Example: value 50, min 0.1 and max 20.1 give
-            ' (50/100)*20.0 = 10.0 ms.
+            ' 0.1 + (50/100)*20.0 = 10.1 ms.
             smx15m5X_GetExposureFramerateMaxMs(tmp, maxExp)
-            temp = (exp_trb.Value / 100) * (maxExp - min)
+            temp = min + (exp_trb.Value / 100) * (maxExp - min)
             ' rexp receives the exposure the camera actually applied, which is what the label
             ' shows.
             If smx15m5X_SetExposureMs(tmp, temp, rexp) Then

@@ -163,7 +163,7 @@ Public Class Form1Tests
             Scroll(f.exp_trb, 50)
             smx15m5X_GetExposureMs(h, exposure)
             smx15m5X_CloseDevice(h)
-            Assert.Equal((0.5 * (expmax - 0.1)).ToString("F2"), exposure.ToString("F2"))
+            Assert.Equal((0.1 + 0.5 * (expmax - 0.1)).ToString("F2"), exposure.ToString("F2"))
             Assert.Equal(exposure.ToString("F2"), f.exp_l.Text)
         End Using
     End Sub
