@@ -407,8 +407,8 @@ Public Class Form1
             bmp.Dispose()
             Return
         End If
-        ' The timeout is in milliseconds. Non-numeric text makes Val return 0, and so does a
-        ' negative number here.
+        ' The timeout is in milliseconds. Non-numeric text makes Val return 0, and a negative
+        ' number counts as 0.
         _timeout = Math.Max(0, Val(tout_tb.Text))
 
         tmp = smx15m5X_OpenDevice(devnum)
