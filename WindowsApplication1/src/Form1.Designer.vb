@@ -89,7 +89,7 @@ Partial Class Form1
         Me.exp_l = New System.Windows.Forms.Label()
         Me.update_b = New System.Windows.Forms.Button()
         Me.Button1 = New System.Windows.Forms.Button()
-        Me.vldeo_pb = New System.Windows.Forms.PictureBox()
+        Me.video_pb = New System.Windows.Forms.PictureBox()
         Me.reset_b = New System.Windows.Forms.Button()
         Me.GroupBox1.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
@@ -104,7 +104,7 @@ Partial Class Form1
         Me.GroupBox6.SuspendLayout()
         Me.GroupBox5.SuspendLayout()
         Me.GroupBox4.SuspendLayout()
-        CType(Me.vldeo_pb, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.video_pb, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'res_l
@@ -796,14 +796,14 @@ Partial Class Form1
         Me.Button1.Text = "Stream On"
         Me.Button1.UseVisualStyleBackColor = True
         '
-        'vldeo_pb
+        'video_pb
         '
-        Me.vldeo_pb.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.vldeo_pb.Location = New System.Drawing.Point(43, 363)
-        Me.vldeo_pb.Name = "vldeo_pb"
-        Me.vldeo_pb.Size = New System.Drawing.Size(624, 320)
-        Me.vldeo_pb.TabIndex = 4
-        Me.vldeo_pb.TabStop = False
+        Me.video_pb.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.video_pb.Location = New System.Drawing.Point(43, 363)
+        Me.video_pb.Name = "video_pb"
+        Me.video_pb.Size = New System.Drawing.Size(624, 320)
+        Me.video_pb.TabIndex = 4
+        Me.video_pb.TabStop = False
         '
         'reset_b
         '
@@ -819,7 +819,7 @@ Partial Class Form1
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(683, 693)
-        Me.Controls.Add(Me.vldeo_pb)
+        Me.Controls.Add(Me.video_pb)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.GroupBox1)
         Me.Name = "Form1"
@@ -845,7 +845,7 @@ Partial Class Form1
         Me.GroupBox5.PerformLayout()
         Me.GroupBox4.ResumeLayout(False)
         Me.GroupBox4.PerformLayout()
-        CType(Me.vldeo_pb, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.video_pb, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
     End Sub
@@ -906,7 +906,7 @@ Partial Class Form1
     Friend WithEvents freq_cb As System.Windows.Forms.ComboBox
     Friend WithEvents freq_l As System.Windows.Forms.Label
     Friend WithEvents Label21 As System.Windows.Forms.Label
-    Friend WithEvents vldeo_pb As System.Windows.Forms.PictureBox
+    Friend WithEvents video_pb As System.Windows.Forms.PictureBox
     Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
     Friend WithEvents height_l As System.Windows.Forms.Label
     Friend WithEvents Label25 As System.Windows.Forms.Label

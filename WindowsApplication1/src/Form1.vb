@@ -56,8 +56,8 @@ Public Class Form1
         If (res <> -1) Then
             smx15m5X_GetFrameParams(res, fparams)
             With fparams
-                .Width = vldeo_pb.Width
-                .Height = vldeo_pb.Height
+                .Width = video_pb.Width
+                .Height = video_pb.Height
                 .Decimation = 1
                 .MirrorH = False
                 .MirrorV = False
@@ -105,15 +105,15 @@ Public Class Form1
     ''' then stops streaming and closes its own handle.
     ''' </summary>
     Private Sub grabandshow()
-        Dim g As System.Drawing.Graphics = vldeo_pb.CreateGraphics
-        Dim bmp = New Bitmap(vldeo_pb.Width, vldeo_pb.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
-        Dim Rect As New Rectangle(0, 0, vldeo_pb.Width, vldeo_pb.Height)
+        Dim g As System.Drawing.Graphics = video_pb.CreateGraphics
+        Dim bmp = New Bitmap(video_pb.Width, video_pb.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+        Dim Rect As New Rectangle(0, 0, video_pb.Width, video_pb.Height)
 
         HforThread = smx15m5X_OpenDevice(devnum)
         smx15m5X_GetFrameParams(HforThread, fparams)
         With fparams
-            .Width = vldeo_pb.Width
-            .Height = vldeo_pb.Height
+            .Width = video_pb.Width
+            .Height = video_pb.Height
             .Decimation = 1
             .MirrorH = False
             .MirrorV = False
@@ -304,7 +304,7 @@ Public Class Form1
         End If
     End Sub
 
-    Public Sub vldeo_pb_Click(sender As System.Object, e As System.EventArgs) Handles vldeo_pb.Click
+    Public Sub video_pb_Click(sender As System.Object, e As System.EventArgs) Handles video_pb.Click
 
     End Sub
 
@@ -394,9 +394,9 @@ Public Class Form1
     End Sub
 
     Private Sub pulse_b_Click(sender As System.Object, e As System.EventArgs) Handles pulse_b.Click
-        Dim g As System.Drawing.Graphics = vldeo_pb.CreateGraphics
-        Dim bmp = New Bitmap(vldeo_pb.Width, vldeo_pb.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
-        Dim Rect As New Rectangle(0, 0, vldeo_pb.Width, vldeo_pb.Height)
+        Dim g As System.Drawing.Graphics = video_pb.CreateGraphics
+        Dim bmp = New Bitmap(video_pb.Width, video_pb.Height, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+        Dim Rect As New Rectangle(0, 0, video_pb.Width, video_pb.Height)
         Dim r As Boolean
         Dim tmp As Integer = -1
         Dim _timeout As UInt32
@@ -416,8 +416,8 @@ Public Class Form1
             r = smx15m5X_SetSnapshotParams(tmp, _timeout, inverted_chb.Checked)
             smx15m5X_GetFrameParams(tmp, fparams)
             With fparams
-                .Width = vldeo_pb.Width
-                .Height = vldeo_pb.Height
+                .Width = video_pb.Width
+                .Height = video_pb.Height
                 .Decimation = 1
                 .MirrorH = False
                 .MirrorV = False

@@ -96,8 +96,8 @@ Public Class Form1Tests
         Assert.Equal("Color", f.sensor_l.Text)
         Assert.Equal("2592", f.maxw_l.Text)
         Assert.Equal("1944", f.maxh_l.Text)
-        Assert.Equal(f.vldeo_pb.Width.ToString, f.width_l.Text)
-        Assert.Equal(f.vldeo_pb.Height.ToString, f.height_l.Text)
+        Assert.Equal(f.video_pb.Width.ToString, f.width_l.Text)
+        Assert.Equal(f.video_pb.Height.ToString, f.height_l.Text)
         Assert.Equal("0", f.startx_l.Text)
         Assert.Equal("96", f.freq_l.Text)
         Dim h = smx15m5X_OpenDevice(0), fr As Double
@@ -222,8 +222,8 @@ Public Class Form1Tests
         Using f = ShowForm1()
             f.show_b.PerformClick()
             Assert.Equal("Stop", f.show_b.Text)
-            Assert.True(WaitFor(Function() RedPixelsOnScreen(f.vldeo_pb) > f.vldeo_pb.Width \ 16))
-            Assert.True(RedPixelsIn(f.rgbBuffer, f.vldeo_pb.Width) > f.vldeo_pb.Width \ 16)
+            Assert.True(WaitFor(Function() RedPixelsOnScreen(f.video_pb) > f.video_pb.Width \ 16))
+            Assert.True(RedPixelsIn(f.rgbBuffer, f.video_pb.Width) > f.video_pb.Width \ 16)
             f.show_b.PerformClick()
             Assert.Equal("Start", f.show_b.Text)
             Assert.True(WaitFor(Function() StreamMode() = 0))
@@ -236,8 +236,8 @@ Public Class Form1Tests
             f.inverted_chb.Checked = True
             f.pulse_b.PerformClick()
             Assert.Equal("OK", f.snapres_l.Text)
-            Assert.True(RedPixelsIn(f.rgbBuffer, f.vldeo_pb.Width) > f.vldeo_pb.Width \ 16)
-            Assert.True(RedPixelsOnScreen(f.vldeo_pb) > f.vldeo_pb.Width \ 16)
+            Assert.True(RedPixelsIn(f.rgbBuffer, f.video_pb.Width) > f.video_pb.Width \ 16)
+            Assert.True(RedPixelsOnScreen(f.video_pb) > f.video_pb.Width \ 16)
             Assert.Equal(0, StreamMode())
         End Using
     End Sub
