@@ -88,7 +88,7 @@ Partial Class Form1
         Me.Label5 = New System.Windows.Forms.Label()
         Me.exp_l = New System.Windows.Forms.Label()
         Me.update_b = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.stream_b = New System.Windows.Forms.Button()
         Me.video_pb = New System.Windows.Forms.PictureBox()
         Me.reset_b = New System.Windows.Forms.Button()
         Me.GroupBox1.SuspendLayout()
@@ -244,7 +244,7 @@ Partial Class Form1
         Me.GroupBox2.Controls.Add(Me.GroupBox7)
         Me.GroupBox2.Controls.Add(Me.show_b)
         Me.GroupBox2.Controls.Add(Me.GroupBox3)
-        Me.GroupBox2.Controls.Add(Me.Button1)
+        Me.GroupBox2.Controls.Add(Me.stream_b)
         Me.GroupBox2.Location = New System.Drawing.Point(147, 26)
         Me.GroupBox2.Name = "GroupBox2"
         Me.GroupBox2.Size = New System.Drawing.Size(531, 331)
@@ -787,14 +787,14 @@ Partial Class Form1
         Me.update_b.Text = "Update"
         Me.update_b.UseVisualStyleBackColor = True
         '
-        'Button1
+        'stream_b
         '
-        Me.Button1.Location = New System.Drawing.Point(12, 19)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(68, 23)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "Stream On"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.stream_b.Location = New System.Drawing.Point(12, 19)
+        Me.stream_b.Name = "stream_b"
+        Me.stream_b.Size = New System.Drawing.Size(68, 23)
+        Me.stream_b.TabIndex = 0
+        Me.stream_b.Text = "Stream On"
+        Me.stream_b.UseVisualStyleBackColor = True
         '
         'video_pb
         '
@@ -861,7 +861,7 @@ Partial Class Form1
     Friend WithEvents sensor_l As System.Windows.Forms.Label
     Friend WithEvents sernum_l As System.Windows.Forms.Label
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents stream_b As System.Windows.Forms.Button
     Friend WithEvents update_b As System.Windows.Forms.Button
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents Label7 As System.Windows.Forms.Label

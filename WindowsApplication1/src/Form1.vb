@@ -145,7 +145,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+    Private Sub stream_b_Click(sender As System.Object, e As System.EventArgs) Handles stream_b.Click
         Dim tmp = -1
 
         tmp = smx15m5X_OpenDevice(devnum)
@@ -154,11 +154,11 @@ Public Class Form1
             If smode = True Then
                 smx15m5X_SetStreamMode(tmp, 0)
                 smode = False
-                Button1.Text = "Stream On"
+                stream_b.Text = "Stream On"
             Else
                 smx15m5X_SetStreamMode(tmp, 1)
                 smode = True
-                Button1.Text = "Stream Off"
+                stream_b.Text = "Stream Off"
             End If
 
             smx15m5X_CloseDevice(tmp)

@@ -146,11 +146,11 @@ Public Class Form1Tests
     <Fact>
     Sub StreamButtonSwitchesTheStreamMode()
         Using f = ShowForm1()
-            f.Button1.PerformClick()
-            Assert.Equal("Stream Off", f.Button1.Text)
+            f.stream_b.PerformClick()
+            Assert.Equal("Stream Off", f.stream_b.Text)
             Assert.Equal(1, StreamMode())
-            f.Button1.PerformClick()
-            Assert.Equal("Stream On", f.Button1.Text)
+            f.stream_b.PerformClick()
+            Assert.Equal("Stream On", f.stream_b.Text)
             Assert.Equal(0, StreamMode())
         End Using
     End Sub
@@ -268,7 +268,7 @@ Public Class Form1Tests
             ' The scan opened the camera it found in between.
             Assert.Equal(before + 2, after)
             ' The camera attached after the start is the one that the buttons now drive.
-            f.Button1.PerformClick()
+            f.stream_b.PerformClick()
             Assert.Equal(1, StreamMode())
         End Using
     End Sub
