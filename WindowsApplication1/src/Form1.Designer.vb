@@ -36,7 +36,7 @@ Partial Class Form1
         Me.GroupBox2 = New System.Windows.Forms.GroupBox()
         Me.freq_cb = New System.Windows.Forms.ComboBox()
         Me.Label20 = New System.Windows.Forms.Label()
-        Me.TextBox1 = New System.Windows.Forms.TextBox()
+        Me.frate_tb = New System.Windows.Forms.TextBox()
         Me.Label19 = New System.Windows.Forms.Label()
         Me.setfr_b = New System.Windows.Forms.Button()
         Me.setminfr_b = New System.Windows.Forms.Button()
@@ -226,7 +226,7 @@ Partial Class Form1
         Me.GroupBox2.Controls.Add(Me.reset_b)
         Me.GroupBox2.Controls.Add(Me.freq_cb)
         Me.GroupBox2.Controls.Add(Me.Label20)
-        Me.GroupBox2.Controls.Add(Me.TextBox1)
+        Me.GroupBox2.Controls.Add(Me.frate_tb)
         Me.GroupBox2.Controls.Add(Me.Label19)
         Me.GroupBox2.Controls.Add(Me.setfr_b)
         Me.GroupBox2.Controls.Add(Me.setminfr_b)
@@ -269,12 +269,12 @@ Partial Class Form1
         Me.Label20.TabIndex = 12
         Me.Label20.Text = "Gain"
         '
-        'TextBox1
+        'frate_tb
         '
-        Me.TextBox1.Location = New System.Drawing.Point(190, 37)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(56, 20)
-        Me.TextBox1.TabIndex = 11
+        Me.frate_tb.Location = New System.Drawing.Point(190, 37)
+        Me.frate_tb.Name = "frate_tb"
+        Me.frate_tb.Size = New System.Drawing.Size(56, 20)
+        Me.frate_tb.TabIndex = 11
         '
         'Label19
         '
@@ -882,7 +882,7 @@ Partial Class Form1
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents expmin_l As System.Windows.Forms.Label
     Friend WithEvents Label20 As System.Windows.Forms.Label
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents frate_tb As System.Windows.Forms.TextBox
     Public WithEvents Label19 As System.Windows.Forms.Label
     Friend WithEvents setfr_b As System.Windows.Forms.Button
     Friend WithEvents setminfr_b As System.Windows.Forms.Button

@@ -93,7 +93,7 @@ Public Class Form1
             sernum_l.Text = CameraInfoEx.HWSerial.ToString
             res_l.Text = fparams.Height.ToString
             res_l.Text = devnum.ToString
-            TextBox1.Text = (fr.ToString("F2"))
+            frate_tb.Text = (fr.ToString("F2"))
             smx15m5X_CloseDevice(res)
         End If
         update_settings()
@@ -228,7 +228,7 @@ Public Class Form1
             If smx15m5X_SetMinFrameRate(tmp) Then
                 smx15m5X_GetFrameRate(tmp, fr)
                 frate_l.Text = fr.ToString("F2")
-                TextBox1.Text = fr.ToString("F2")
+                frate_tb.Text = fr.ToString("F2")
             End If
             smx15m5X_CloseDevice(tmp)
         End If
@@ -244,7 +244,7 @@ Public Class Form1
             If smx15m5X_SetMaxFrameRate(tmp) Then
                 smx15m5X_GetFrameRate(tmp, fr)
                 frate_l.Text = fr.ToString("F2")
-                TextBox1.Text = fr.ToString("F2")
+                frate_tb.Text = fr.ToString("F2")
             End If
             smx15m5X_CloseDevice(tmp)
         End If
@@ -327,11 +327,11 @@ Public Class Form1
         If (tmp <> -1) Then
             ' Val reads only a leading number and always uses "." as the decimal point. Text that
             ' is not a number gives 0.
-            temp = Val(TextBox1.Text)
+            temp = Val(frate_tb.Text)
             ' fr comes back as the rate actually set and replaces what was typed.
             If smx15m5X_SetFrameRate(tmp, temp, fr) Then
                 frate_l.Text = fr.ToString("F2")
-                TextBox1.Text = fr.ToString("F2")
+                frate_tb.Text = fr.ToString("F2")
             End If
             smx15m5X_CloseDevice(tmp)
         End If

@@ -103,7 +103,7 @@ Public Class Form1Tests
         Dim h = smx15m5X_OpenDevice(0), fr As Double
         smx15m5X_GetFrameRate(h, fr)
         smx15m5X_CloseDevice(h)
-        Assert.Equal(fr.ToString("F2"), f.TextBox1.Text)
+        Assert.Equal(fr.ToString("F2"), f.frate_tb.Text)
     End Sub
 
     <Fact>
@@ -138,7 +138,7 @@ Public Class Form1Tests
             Assert.Equal(0.1.ToString("F2"), f.expmin_l.Text)
             Assert.Equal(frmin.ToString("F2"), f.fratemin_l.Text)
             Assert.Equal(frmax.ToString("F2"), f.fratemax_l.Text)
-            Assert.Equal(f.TextBox1.Text, f.frate_l.Text)
+            Assert.Equal(f.frate_tb.Text, f.frate_l.Text)
             Assert.Equal("60", f.freq_l.Text)
         End Using
     End Sub
@@ -183,27 +183,27 @@ Public Class Form1Tests
     <Fact>
     Sub FrameRateSetSetMinAndSetMax()
         Using f = ShowForm1()
-            f.TextBox1.Text = "5.5"
+            f.frate_tb.Text = "5.5"
             f.setfr_b.PerformClick()
-            Assert.Equal(5.5.ToString("F2"), f.TextBox1.Text)
-            Assert.Equal(f.TextBox1.Text, f.frate_l.Text)
+            Assert.Equal(5.5.ToString("F2"), f.frate_tb.Text)
+            Assert.Equal(f.frate_tb.Text, f.frate_l.Text)
             f.setmaxfr_b.PerformClick()
             Dim h = smx15m5X_OpenDevice(0), frmin, frmax As Double
             smx15m5X_GetFrameRateMinMax(h, frmin, frmax)
             smx15m5X_CloseDevice(h)
-            Assert.Equal(frmax.ToString("F2"), f.TextBox1.Text)
+            Assert.Equal(frmax.ToString("F2"), f.frate_tb.Text)
             f.setminfr_b.PerformClick()
-            Assert.Equal(frmin.ToString("F2"), f.TextBox1.Text)
-            Assert.Equal(f.TextBox1.Text, f.frate_l.Text)
+            Assert.Equal(frmin.ToString("F2"), f.frate_tb.Text)
+            Assert.Equal(f.frate_tb.Text, f.frate_l.Text)
         End Using
     End Sub
 
     <Fact>
     Sub TextInTheFrameRateBoxAsksForZeroAndShowsWhatWasApplied()
         Using f = ShowForm1()
-            f.TextBox1.Text = "fast"
+            f.frate_tb.Text = "fast"
             f.setfr_b.PerformClick()
-            Assert.Equal(1.0.ToString("F2"), f.TextBox1.Text)
+            Assert.Equal(1.0.ToString("F2"), f.frate_tb.Text)
         End Using
     End Sub
 
