@@ -53,14 +53,14 @@ Module smx15wrap
         Dim MaxWidth As Integer
         Dim MaxHeight As Integer
         'Reserved fields
-        Dim Foo1 As UInt64
-        Dim Foo2 As UInt64
-        Dim Foo3 As UInt64
-        Dim Foo4 As UInt64
-        Dim Foo5 As UInt64
-        Dim Foo6 As UInt64
-        Dim Foo7 As UInt64
-        Dim Foo8 As UInt64
+        Dim Reserved1 As UInt64
+        Dim Reserved2 As UInt64
+        Dim Reserved3 As UInt64
+        Dim Reserved4 As UInt64
+        Dim Reserved5 As UInt64
+        Dim Reserved6 As UInt64
+        Dim Reserved7 As UInt64
+        Dim Reserved8 As UInt64
     End Structure
 
     ' Structure for smx15m5X_GetCameraInfoEx
