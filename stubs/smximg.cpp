@@ -5,12 +5,12 @@
 
 // Turns a raw GRBG mosaic (row 0: G R G R..., row 1: B G B G...) of Width x Height bytes into
 // three bytes a pixel in the order of a Format24bppRgb bitmap: blue, green, red.
-extern "C" int bilinear24grbg(uint8_t *rawbufer, uint32_t Width, uint32_t Height, uint8_t *rgbbuffer)
+extern "C" int bilinear24grbg(uint8_t *rawbuffer, uint32_t Width, uint32_t Height, uint8_t *rgbbuffer)
 {
-    if (rawbufer == NULL || rgbbuffer == NULL)
+    if (rawbuffer == NULL || rgbbuffer == NULL)
         return 0;
     try {
-        cv::Mat raw((int)Height, (int)Width, CV_8UC1, rawbufer);
+        cv::Mat raw((int)Height, (int)Width, CV_8UC1, rawbuffer);
         cv::Mat bgr((int)Height, (int)Width, CV_8UC3, rgbbuffer);
         cv::cvtColor(raw, bgr, cv::COLOR_BayerGRBG2BGR);
         return bgr.data == rgbbuffer;

@@ -186,8 +186,8 @@ Module smx15wrap
     Public Declare Function smx15m5X_SetEventsState Lib "smx15m5X.dll" (ByVal DeviceHandle As Integer, ByVal Value As Byte, ByVal Mask As Byte) As Boolean
     Public Declare Function smx15m5X_CheckEventsState Lib "smx15m5X.dll" (ByVal DeviceHandle As Integer, ByRef FrameInfo As TFrameInfo, ByVal Value As Byte, ByVal Mask As Byte) As Boolean
 
-    '    bilinear24grbg(uint8_t *rawbufer, uint32_t Width, uint32_t Height, uint8_t *rgbbuffer)
-    Public Declare Function bilinear24grbg Lib "smximg.dll" (ByVal rawbufer As Byte(), ByVal Width As UInt32, ByVal Height As UInt32, ByVal rgbbuffer As Byte()) As Boolean
+    '    bilinear24grbg(uint8_t *rawbuffer, uint32_t Width, uint32_t Height, uint8_t *rgbbuffer)
+    Public Declare Function bilinear24grbg Lib "smximg.dll" (ByVal rawbuffer As Byte(), ByVal Width As UInt32, ByVal Height As UInt32, ByVal rgbbuffer As Byte()) As Boolean
 
 
 End Module
