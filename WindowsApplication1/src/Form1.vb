@@ -170,7 +170,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Label5_Click(sender As System.Object, e As System.EventArgs) Handles expmin_l.Click, fratemin_l.Click, frate_l.Click, fratemax_l.Click, expmax_l.Click, exp_l.Click, gain_l.Click
+    Private Sub value_l_Click(sender As System.Object, e As System.EventArgs) Handles expmin_l.Click, fratemin_l.Click, frate_l.Click, fratemax_l.Click, expmax_l.Click, exp_l.Click, gain_l.Click
 
     End Sub
 
